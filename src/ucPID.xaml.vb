@@ -63,6 +63,13 @@ Public Class ucPid
    End Sub
 
    ''' <summary>
+   ''' Does not set a name, because the checked button sets it
+   ''' </summary>
+   Public Sub SetName(ItemName As String) Implements ItemInterface.SetName
+
+   End Sub
+
+   ''' <summary>
    ''' Get the data that the item represents
    ''' </summary>
    Public Function GetData() As String Implements ItemInterface.GetData
