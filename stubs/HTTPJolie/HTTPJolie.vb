@@ -28,7 +28,7 @@ Public Module HTTPJolieStandIn
          Do
             Answer(listener.GetContext(), collections)
          Loop
-      Catch ex As Exception When Not listener.IsListening
+      Catch ex As Exception When TypeOf ex Is HttpListenerException OrElse TypeOf ex Is ObjectDisposedException
          ' Stopped
       End Try
    End Sub
