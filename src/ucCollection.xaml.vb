@@ -40,8 +40,8 @@ Public Class ucCollection
       If clsSettings.HTTPJolieAvailable Then
          'retrieve available custom collections
          Dim tcpr = clsJolie.GetResult("?cmd=""getdata""&item=""customcollections""")
-         ' Any status other than "200" is thrown with the plugin's description. It is not caught
-         ' here, so the last three items are not added.
+         ' Any status other than "200" is shown with the plugin's description, and the last three
+         ' items are still added.
          If tcpr.HTTPResult = "200" Then
 
             'now to add the customcollections
@@ -59,7 +59,7 @@ Public Class ucCollection
             ' reachable, nothing is selected.
             cboCollection.SelectedIndex = 1
          Else
-            Throw New Exception(tcpr.Description)
+            clsError.ShowError(New Exception(tcpr.Description))
 
          End If
       End If
