@@ -76,7 +76,7 @@ Public Class MainWindow
             If rbDeveloper.IsChecked Then
                 ' Developer form doubles every quote and wraps the whole string in quotes. For
                 ' example, ?cmd="ping" becomes "?cmd=""ping""".
-                command = """" & command.Replace("""", $"{""""}{""""}") & """"
+                command = """" & command.Replace("""", """""") & """"
 
             End If
 

@@ -75,10 +75,9 @@ Module modEhelp
       Try
          ' A missing file is reported to the user instead of being passed to the help viewer.
          If IO.File.Exists(helpfile) Then
-            Dim ChmNav As HelpNavigator = HelpNavigator.TopicId
             ' With HelpNavigator.TopicId, the topic is given as the text of its ID, for example
             ' "47" for HELP_IssuingHTTPJoliecommands. No owner control is given.
-            Forms.Help.ShowHelp(Nothing, helpfile, ChmNav, TopicId.ToString)
+            Forms.Help.ShowHelp(Nothing, helpfile, HelpNavigator.TopicId, TopicId.ToString)
          Else
             MessageBox.Show("Command Reference not found", My.Application.Info.ProductName,
                             MessageBoxButton.OK, MessageBoxImage.Hand)
