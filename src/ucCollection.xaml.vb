@@ -39,14 +39,14 @@ Public Class ucCollection
 
       If clsSettings.HTTPJolieAvailable Then
          'retrieve available custom collections
-         Dim tcpr = clsJolie.GetResult("?cmd=""getdata""&item=""customcollections""")
+         Dim result = clsJolie.GetResult("?cmd=""getdata""&item=""customcollections""")
          ' Any status other than "200" is shown with the plugin's description, and the last three
          ' items are still added.
-         If tcpr.HTTPResult = "200" Then
+         If result.HTTPResult = "200" Then
 
             'now to add the customcollections
             Dim xmlData As New XmlDocument
-            xmlData.LoadXml(tcpr.RawData)
+            xmlData.LoadXml(result.RawData)
 
             ' The reply must have a CustomCollections root. Otherwise SelectSingleNode returns
             ' Nothing and this line throws.
@@ -59,7 +59,7 @@ Public Class ucCollection
             ' reachable, nothing is selected.
             cboCollection.SelectedIndex = 1
          Else
-            clsError.ShowError(New Exception(tcpr.Description))
+            clsError.ShowError(New Exception(result.Description))
 
          End If
       End If
